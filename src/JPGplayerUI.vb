@@ -22,8 +22,8 @@ Public Class JPGplayerUI
     ''' <summary>
     ''' Route vertices at least 2 apart. When empty, frames are kept without placement.
     ''' </summary>
-    Private _PrimaryRouteTaken As List(Of dPT3d)
-    Private _StoryBoard As List(Of clsFrameInfo)
+    Private _PrimaryRouteTaken As New List(Of dPT3d)
+    Private _StoryBoard As New List(Of clsFrameInfo)
     Private _sFolder As String
     Private _iLoadedImageNum As Integer
     Private _bZooming As Boolean
@@ -58,7 +58,7 @@ Public Class JPGplayerUI
         End If
 
         Try
-            Dim oBM As New Bitmap(sPreviewFile)
+            Dim oBM As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(sPreviewFile)))
             If (_g Is Nothing) Then
                 _g = pic.CreateGraphics()
             End If
@@ -270,6 +270,7 @@ Public Class JPGplayerUI
         Else
             'Static image based JPG or BMP are absed on filenames and file times
             Dim sImages() As String = System.IO.Directory.GetFiles(sJPGCachefolder, "*." & _sEXT)
+            Array.Sort(sImages)
             'Then basd it on image date/time??
             'Ignore seconds give ee and milliseconds .000-.100
             'EG 2008.05.09_18-41-58-739.JPG
@@ -469,6 +470,8 @@ Public Class JPGplayerUI
                 'Failed To load
                 Return False
             End If
+            ' Where the file system tells case apart, take the extension as the images have it.
+            _sEXT = IO.Path.GetExtension(IO.Directory.GetFiles(sJPGCachefolder).First(Function(f) f.ToUpper.EndsWith("." & _sEXT))).Substring(1)
         Else
             _bIsVideoBased = True
             _sEXT = "JPG"
@@ -477,7 +480,7 @@ Public Class JPGplayerUI
         sVideoFocusPointOffset = pelritoUtils.GetSetting("VS" & iCameraNum & "FocusPoint", sINFO, iNotFoundValue)
         sVideoStartTime = pelritoUtils.GetSetting("VS" & iCameraNum & "StartTime", sINFO, iNotFoundValue)
         'Now one alignment Doptrac log
-        dGMT = pelritoUtils.ToDouble(pelritoUtils.GetSetting("GMTOffset", sINFO, iNotFoundValue))
+        dGMT = pelritoUtils.ToDouble(pelritoUtils.GetSetting("GMToffset", sINFO, iNotFoundValue))
         _dFPS = pelritoUtils.ToDouble(pelritoUtils.GetSetting("FPS", sINFO, iNotFoundValue))
         If _dFPS = 0 Then _dFPS = 30
         _sFolder = sJPGCachefolder
@@ -493,8 +496,7 @@ Public Class JPGplayerUI
         DumpFrameXYZ(System.IO.Path.ChangeExtension(sCameraLOGfile, ".CSV"))
 
         Setplaybackspeed(5)
-        ' Starts at index 1. With fewer than two frames nothing is drawn.
-        LoadImage(1)
+        LoadImage(0)
 
         Me.Enabled = True
         Return True
