@@ -39,4 +39,77 @@ Public Class PlayerTests
         pelritoUtils.SetSetting("VS1MPG", sDir & "/Missing.zip", sInfo)
         Assert.False(New JPGplayerUI().LoadPlayer(sInfo, 1))
     End Sub
+
+    <Fact>
+    Public Sub J6_SpaceKeyPlaysAtTheSpeedsJumpAndPauses()
+        Dim p As JPGplayerUI = LoadedPlayer("J6run")
+        p.Setplaybackspeed(9)
+        Raise(p.TextBox1, "OnKeyDown", New KeyEventArgs(Keys.Space))
+        Dim dtEnd As Date = Date.Now.AddSeconds(3)
+        While FrameOf(p) = 0 And Date.Now < dtEnd
+            Pump(5)
+        End While
+        Raise(p.TextBox1, "OnKeyDown", New KeyEventArgs(Keys.Space))
+        Assert.Equal(2, FrameOf(p))
+        Pump(400)
+        Assert.Equal(2, FrameOf(p))
+    End Sub
+
+    <Fact>
+    Public Sub J7_KeysWheelAndCallsDrawTheFrameAskedFor()
+        Dim p As JPGplayerUI = LoadedPlayer("J7run")
+        HoldKeys(Keys.None)
+        Raise(p.TextBox1, "OnKeyDown", New KeyEventArgs(Keys.Right))
+        Assert.Equal(1, FrameOf(p))
+        Raise(p.picJPG, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 10, 10, -120))
+        Assert.Equal(2, FrameOf(p))
+        Raise(p.TextBox1, "OnKeyDown", New KeyEventArgs(Keys.Left))
+        Assert.Equal(1, FrameOf(p))
+        p.AdvanceFrame(3)
+        Assert.Equal(4, FrameOf(p))
+        p.QuickFrameAdvance(-2)
+        Assert.Equal(2, FrameOf(p))
+        p.SetSpecificFrame(7)
+        Assert.Equal(7, FrameOf(p))
+        Assert.True(p.FindFrameTime(FirstFix.AddHours(1).AddSeconds(3.2)))
+        Assert.Equal(3, FrameOf(p))
+        Assert.False(p.FindFrameTime(FirstFix.AddHours(2)))
+    End Sub
+
+    <Fact>
+    Public Sub J7_ExactFrameSyncFindsTheChainageGoingForwardAndBack()
+        Dim p As JPGplayerUI = LoadedPlayer("J7sync")
+        For Each a As Double() In {New Double() {34.5, 5}, New Double() {36.5, 7}, New Double() {31.5, 2}, New Double() {50, 2}}
+            p.ExactFrameSync(a(0))
+            Assert.Equal(CInt(a(1)), FrameOf(p))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub J8_CtrlWheelZoomsAboutTheCursorUntilTheFrameChanges()
+        Dim p As JPGplayerUI = LoadedPlayer("J8run")
+        Dim isWhite = Function() ScreenPixel(p.picJPG, 120, 150).GetBrightness() > 0.5
+        Assert.False(isWhite())
+        HoldKeys(Keys.Control)
+        For i As Integer = 1 To 12
+            Raise(p.picJPG, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 300, 150, -120))
+        Next
+        Pump(100)
+        Assert.True(isWhite())
+        Assert.Equal(0, FrameOf(p))
+        For i As Integer = 1 To 12
+            Raise(p.picJPG, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 300, 150, 120))
+        Next
+        Pump(100)
+        Assert.False(isWhite())
+        For i As Integer = 1 To 12
+            Raise(p.picJPG, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 300, 150, -120))
+        Next
+        HoldKeys(Keys.None)
+        Pump(100)
+        Assert.True(isWhite())
+        p.AdvanceFrame(1)
+        Pump(100)
+        Assert.False(isWhite())
+    End Sub
 End Class

@@ -57,21 +57,26 @@ Friend Module TestKit
         sw.Close()
     End Sub
 
-    Public Function NorthRun(ByVal iSeconds As Integer) As IEnumerable(Of Tuple(Of Date, Double, Double))
-        Return Enumerable.Range(0, iSeconds + 1).Select(Function(i) Tuple.Create(FirstFix.AddSeconds(i), 1000.0, 2000.0 + 10 * i))
+    Public Function NorthRun(ByVal dtFrom As Date, ByVal iSeconds As Integer) As IEnumerable(Of Tuple(Of Date, Double, Double))
+        Return Enumerable.Range(0, iSeconds + 1).Select(Function(i) Tuple.Create(dtFrom.AddSeconds(i), 1000.0, 2000.0 + 10 * i))
     End Function
 
     ''' <summary>A one-camera job in sDir: frames from 13:23:23.000 local (+1 h) every 100 ms.</summary>
     Public Function MakeJob(ByVal sDir As String, ByVal sRun As String, Optional ByVal iFrames As Integer = 10, Optional ByVal sCL As String = "") As String
         Dim sInfo As String = IO.Path.Combine(sDir, "job.info")
         MakeFrames(StreamFolder(sRun), sRun, FirstFix.AddHours(1).AddSeconds(3), iFrames, 100)
-        WriteGGA(IO.Path.Combine(sDir, "job.LOG"), NorthRun(20))
+        WriteGGA(IO.Path.Combine(sDir, "job.LOG"), NorthRun(FirstFix, 20))
         Dim aSettings As String()() = {New String() {"NumVideos", "1"}, New String() {"GMToffset", "+1"}, New String() {"FPS", "5"}, New String() {"CL", sCL},
                                        New String() {"VS1MPG", sDir & "/" & sRun & ".zip"}, New String() {"VS1Log", sDir & "/job.LOG"}}
         For Each a In aSettings
             pelritoUtils.SetSetting(a(0), a(1), sInfo)
         Next
         Return sInfo
+    End Function
+
+    '''<summary>The frame number in the name of the frame a player shows.</summary>
+    Public Function FrameOf(ByVal p As JPGplayerUI) As Integer
+        Return pelritoUtils.getCSVFieldI(1, IO.Path.GetFileName(p.GetLoadedImageName()), "_")
     End Function
 
     Public Function ReadCSV(ByVal sFile As String) As List(Of String())
