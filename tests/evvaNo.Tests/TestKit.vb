@@ -79,6 +79,29 @@ Friend Module TestKit
         Return pelritoUtils.getCSVFieldI(1, IO.Path.GetFileName(p.GetLoadedImageName()), "_")
     End Function
 
+    '''<summary>MultiPlayerUI loaded as a host does, with Accept pressed in the setup dialog.</summary>
+    Public Function LoadedMulti(ByVal sInfo As String) As MultiPlayerUI
+        Dim m As New MultiPlayerUI
+        Host(m)
+        Answer(Function(f) TypeOf f Is frmVideoJobSetup, Sub(f) ClickLink(CType(f, frmVideoJobSetup).lnkAccept))
+        Assert.True(m.LoadInfoFile(sInfo))
+        Pump(300)
+        Return m
+    End Function
+
+    '''<summary>Camera 2 on the same log, its frames 50 ms after camera 1's.</summary>
+    Public Sub AddCamera2(ByVal sInfo As String, ByVal sRun As String)
+        MakeFrames(StreamFolder(sRun), sRun, FirstFix.AddHours(1).AddSeconds(3.05), 10, 100)
+        pelritoUtils.SetSetting("NumVideos", "2", sInfo)
+        pelritoUtils.SetSetting("VS2MPG", sRun & ".zip", sInfo)
+        pelritoUtils.SetSetting("VS2Log", pelritoUtils.GetSetting("VS1Log", sInfo), sInfo)
+    End Sub
+
+    Public Function WriteCL(ByVal sDir As String, ByVal sLine As String) As String
+        IO.File.WriteAllText(sDir & "/ref.jfl", "{""header"":""CL reference""}" & vbLf & sLine & vbLf & "{""_FOID"":""SIGN7"",""_GEOM"":""POINT (1000 2100)""}" & vbLf)
+        Return sDir & "/ref.jfl"
+    End Function
+
     Public Function ReadCSV(ByVal sFile As String) As List(Of String())
         Return IO.File.ReadAllLines(sFile).Skip(1).Select(Function(s) s.Split(","c)).ToList()
     End Function
@@ -115,18 +138,26 @@ Friend Module TestKit
     End Sub
 
     ''' <summary>Answers the next modal window whose title passes bMatch, from a timer.</summary>
-    Public Sub Answer(ByVal bMatch As Func(Of Form, Boolean), ByVal answer As Action(Of Form))
+    Public Function Answer(ByVal bMatch As Func(Of Form, Boolean), ByVal onShown As Action(Of Form)) As Timer
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms
                                    If f.Visible AndAlso bMatch(f) Then
                                        t.Stop()
-                                       answer(f)
+                                       onShown(f)
                                        Exit For
                                    End If
                                Next
                            End Sub
         t.Start()
+        Return t
+    End Function
+
+    Public Sub AnswerFileDialog(ByVal sTitle As String, ByVal sFile As String)
+        Answer(Function(f) f.Text = sTitle, Sub(f)
+                                                All(f).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.Text = "").Text = sFile
+                                                PressButton(f, "Open")
+                                            End Sub)
     End Sub
 
     ''' <summary>Clicks the button of a message box or file dialog whose text starts with sButton.</summary>
