@@ -112,4 +112,49 @@ Public Class PlayerTests
         Pump(100)
         Assert.False(isWhite())
     End Sub
+
+    Private Function Chainages(ByVal sInfo As String) As Double()
+        Dim p As New JPGplayerUI
+        Host(p)
+        p.LoadPlayer(sInfo, 1)
+        Return ReadCSV(IO.Path.ChangeExtension(sInfo, ".CSV")).Select(Function(r) Math.Round(CDbl(r(4)), 6)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub J5_FramesArePlacedBetweenFixesAndDroppedPastTheTrackAndBadGGALinesAreSkipped()
+        Dim sDir As String = NewFolder()
+        Dim sInfo As String = MakeJob(sDir, "J5track", 0)
+        MakeFrames(StreamFolder("J5track"), "J5track", FirstFix.AddHours(1).AddSeconds(0.6), 10, 200)
+        Dim sBad As String = "$GPRMC,122320.00,A,5130.0000,N,00005.0000,W,0.0,0.0,180626,,,A*6B,1000.000,2900.000,25.1" & vbLf &
+                             "$GPGGA,122320.50,5130.0000,N,00005.0000,W,1,08,0.9,25.1,M,34.0,M,,0000,1000.000,2500.000,25.1" & vbLf &
+                             "$GPGGA,122320.70,5130.0000,N,00005.0000,W,1,08,0.9,25.1,M,34.0,M,,0000*47,1000.000" & vbLf
+        WriteGGA(sDir & "/job.LOG", NorthRun(FirstFix.AddSeconds(1), 1), sBad)
+        Assert.Equal({0, 0, 0, 2, 4, 6, 8}, Chainages(sInfo))
+    End Sub
+
+    <Fact>
+    Public Sub J5_GGATimesTakeTheGMTOffsetAcrossMidnight()
+        Dim sDir As String = NewFolder()
+        Dim sInfo As String = MakeJob(sDir, "J5night", 0)
+        MakeFrames(StreamFolder("J5night"), "J5night", New Date(2026, 6, 19, 0, 0, 3), 3, 100)
+        WriteGGA(sDir & "/job.LOG", NorthRun(New Date(2026, 6, 18, 23, 0, 0), 20))
+        Assert.Equal({30, 31, 32}, Chainages(sInfo))
+        pelritoUtils.SetSetting("GMToffset", "0", sInfo)
+        Assert.Empty(Chainages(sInfo))
+    End Sub
+
+    <Fact>
+    Public Sub J5_BmpIsChosenBeforeJpgAndFrameInfoIsBuiltOnce()
+        Dim sDir As String = NewFolder()
+        Dim sInfo As String = MakeJob(sDir, "J5bmp", 4)
+        MakeFrames(StreamFolder("J5bmp"), "J5bmp", FirstFix.AddHours(1).AddSeconds(5), 2, 100, "bmp")
+        Dim p As New JPGplayerUI
+        Host(p)
+        p.LoadPlayer(sInfo, 1)
+        Assert.Equal(2, p.GetFrameCount())
+        Assert.EndsWith("J5bmp_000000_2026 06 18 13-23-25-000.bmp", p.GetLoadedImageName())
+        MakeFrames(StreamFolder("J5bmp"), "J5bmp", FirstFix.AddHours(1).AddSeconds(6), 3, 100, "bmp")
+        p.LoadPlayer(sInfo, 1)
+        Assert.Equal(2, p.GetFrameCount())
+    End Sub
 End Class

@@ -155,7 +155,7 @@ Friend Module TestKit
 
     Public Sub AnswerFileDialog(ByVal sTitle As String, ByVal sFile As String)
         Answer(Function(f) f.Text = sTitle, Sub(f)
-                                                All(f).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.Text = "").Text = sFile
+                                                All(f).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("(*.")).Text = sFile
                                                 PressButton(f, "Open")
                                             End Sub)
     End Sub
