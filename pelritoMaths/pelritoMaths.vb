@@ -24,7 +24,7 @@ Public Module pelritoMaths
     ''' positive. False with fewer than two vertices or when pt lies beyond either end.
     ''' </summary>
     Public Function CalcChainageDownLine(ByVal line As List(Of dPT3d), ByVal pt As dPT3d, ByRef dChn As Double, ByRef dOffset As Double) As Boolean
-        If line Is Nothing OrElse line.Count < 2 Then Return False
+        If line.Count < 2 Then Return False
         Dim dBest As Double = Double.MaxValue, dStart As Double = 0
         Dim bBeyond As Boolean = True
         For i As Integer = 0 To line.Count - 2

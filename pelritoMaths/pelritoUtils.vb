@@ -39,17 +39,16 @@ Public Module pelritoUtils
     ''' Reads "dd/MM/yyyy HH:mm:ss[.fff]", or "HH:mm:ss[.fff]" alone, which gives today.
     ''' </summary>
     Public Function ToDate(ByVal s As String) As Date
-        Dim aFormats As New List(Of String)
-        For Each sDay As String In New String() {"dd/MM/yyyy ", ""}
-            aFormats.Add(sDay & "HH:mm:ss")
-            For iDigits As Integer = 1 To 7
-                aFormats.Add(sDay & "HH:mm:ss." & New String("f"c, iDigits))
-            Next
-        Next
         Dim dt As Date
-        Date.TryParseExact(s.Trim(), aFormats.ToArray(), CultureInfo.InvariantCulture, DateTimeStyles.None, dt)
+        Date.TryParseExact(s.Trim(), _aDateFormats, CultureInfo.InvariantCulture, DateTimeStyles.None, dt)
         Return dt
     End Function
+
+    ''' <summary>
+    ''' The forms ToDate reads, with 0 to 7 digits of seconds' fraction.
+    ''' </summary>
+    Private ReadOnly _aDateFormats As String() = (From sDay In {"dd/MM/yyyy ", ""}, iDigits In Enumerable.Range(0, 8)
+                                                  Select sDay & "HH:mm:ss" & If(iDigits = 0, "", "." & New String("f"c, iDigits))).ToArray()
 
     ''' <summary>
     ''' The value of sField on a one-line JSON object, quoted or not; "" when absent.

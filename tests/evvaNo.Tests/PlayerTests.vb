@@ -2,10 +2,10 @@
 ''' J5 storyboard, J6 playback, J7 navigation, J8 zoom and J11 queries, through JPGplayerUI.
 ''' </summary>
 Public Class PlayerTests
-    Private Function LoadedPlayer(ByVal sRun As String, Optional ByVal iFrames As Integer = 10) As JPGplayerUI
+    Private Function LoadedPlayer(ByVal sRun As String) As JPGplayerUI
         Dim p As New JPGplayerUI With {.Size = New Size(400, 300)}
         Host(p)
-        Assert.True(p.LoadPlayer(MakeJob(NewFolder(), sRun, iFrames), 1))
+        Assert.True(p.LoadPlayer(MakeJob(NewFolder(), sRun), 1))
         Pump(200)
         Return p
     End Function
