@@ -188,30 +188,30 @@ Public Class JPGplayerUI
     Private Sub LoadAlignment(ByVal sAlignmentLOGfile As String, ByVal myNodeList As List(Of trackNode), ByVal dGMT As Double, ByVal dtStartDateTime As Date)
         myNodeList.Clear()
         If Not IO.File.Exists(sAlignmentLOGfile) Then Return
-        Dim sr As IO.StreamReader = New IO.StreamReader(sAlignmentLOGfile)
-        Dim s As String
-        Do
-            s = sr.ReadLine()
-            If s Is Nothing Then Exit Do
-            If s.StartsWith("$GPGGA") Then
-                Dim sLineparts() As String
-                ' X, Y and Z are read from fields 15 to 17, after the field holding "*". Lines
-                ' with 17 or fewer fields are ignored.
-                sLineparts = s.Split(",")
-                'eg field    1337.470986,N,14637.721152,E         25.1,M        34.0,M 
-                ' index      0             1  2             3  4 5           6    7    8   9 10 11 12 13          14 15            16 17  18  19   20   21   22 
-                If sLineparts.Count > 17 Then
-                    If sLineparts(14).Contains("*") Then 'Bad data at start include this test to avoid garbage vertex
-                        Dim dPt As New dPT3d(pelritoUtils.ToDouble(sLineparts(15)), pelritoUtils.ToDouble(sLineparts(16)), pelritoUtils.ToDouble(sLineparts(17)))
-                        Dim oTrackNode As New trackNode
-                        oTrackNode.dPt = New dPT3d(dPt)
-                        oTrackNode.dtTime = GGAtoDateTime(sLineparts(1), dtStartDateTime, dGMT)
-                        myNodeList.Add(oTrackNode)
+        Using sr As IO.StreamReader = New IO.StreamReader(sAlignmentLOGfile)
+            Dim s As String
+            Do
+                s = sr.ReadLine()
+                If s Is Nothing Then Exit Do
+                If s.StartsWith("$GPGGA") Then
+                    Dim sLineparts() As String
+                    ' X, Y and Z are read from fields 15 to 17, after the field holding "*". Lines
+                    ' with 17 or fewer fields are ignored.
+                    sLineparts = s.Split(",")
+                    'eg field    1337.470986,N,14637.721152,E         25.1,M        34.0,M 
+                    ' index      0             1  2             3  4 5           6    7    8   9 10 11 12 13          14 15            16 17  18  19   20   21   22 
+                    If sLineparts.Count > 17 Then
+                        If sLineparts(14).Contains("*") Then 'Bad data at start include this test to avoid garbage vertex
+                            Dim dPt As New dPT3d(pelritoUtils.ToDouble(sLineparts(15)), pelritoUtils.ToDouble(sLineparts(16)), pelritoUtils.ToDouble(sLineparts(17)))
+                            Dim oTrackNode As New trackNode
+                            oTrackNode.dPt = New dPT3d(dPt)
+                            oTrackNode.dtTime = GGAtoDateTime(sLineparts(1), dtStartDateTime, dGMT)
+                            myNodeList.Add(oTrackNode)
+                        End If
                     End If
                 End If
-            End If
-        Loop
-        sr.Close()
+            Loop
+        End Using
     End Sub
 
     ''' <summary>
@@ -254,52 +254,59 @@ Public Class JPGplayerUI
     ''' </summary>
     Private Sub BuildFrameInfoFile2(ByVal sFrameInfoFile As String, ByVal sJPGCachefolder As String, ByVal sDefaultVideoStartTime As String)
         Dim oStreamWriter As New System.IO.StreamWriter(sFrameInfoFile)
-        If (_bIsVideoBased) Then
-            'Video bout star time 
-            Dim dtTime As Date = pelritoUtils.ToDate(sDefaultVideoStartTime)
-            Dim dFPS As Double = 10
-            For I As Integer = 1 To 99999
-                Dim sKEY As String = I.ToString("00000")
-                Dim sJPGFile As String = sJPGCachefolder & "\" & sKEY & ".JPG"
-                If System.IO.File.Exists(sJPGFile) Then
-                    oStreamWriter.WriteLine(sKEY & "," & dtTime.ToString("HH:mm:ss.fff"))
-                    dtTime = dtTime.AddMilliseconds(1000 / dFPS)
+        Try
+            If (_bIsVideoBased) Then
+                'Video bout star time 
+                Dim dtTime As Date = pelritoUtils.ToDate(sDefaultVideoStartTime)
+                Dim dFPS As Double = 10
+                For I As Integer = 1 To 99999
+                    Dim sKEY As String = I.ToString("00000")
+                    Dim sJPGFile As String = sJPGCachefolder & "\" & sKEY & ".JPG"
+                    If System.IO.File.Exists(sJPGFile) Then
+                        oStreamWriter.WriteLine(sKEY & "," & dtTime.ToString("HH:mm:ss.fff"))
+                        dtTime = dtTime.AddMilliseconds(1000 / dFPS)
 
-                End If
-            Next
-        Else
-            'Static image based JPG or BMP are absed on filenames and file times
-            Dim sImages() As String = System.IO.Directory.GetFiles(sJPGCachefolder, "*." & _sEXT)
-            Array.Sort(sImages)
-            'Then basd it on image date/time??
-            'Ignore seconds give ee and milliseconds .000-.100
-            'EG 2008.05.09_18-41-58-739.JPG
-            Dim iFrameCount As Integer = 0
-            Dim dChainage As Double = 0
-            Dim dFPS As Double = 30
-            Dim bFirstHit As Boolean = True
-            Dim iYear, iMonth, iDay, iHour, iMins, iSecs, iMS As Integer
-            Dim dtTime As Date, dPrevTime As Date
-            For Each sImage As String In sImages
-                Dim sName As String = IO.Path.GetFileNameWithoutExtension(sImage)
-                dtTime = System.IO.File.GetCreationTime(sImage)
-                dtTime = dtTime.AddSeconds(-1)
-                iYear = dtTime.Year
-                iMonth = dtTime.Month
-                iDay = dtTime.Day
-                Dim sTimefield As String = pelritoUtils.getCSVField(2, sName, "_")
-                sTimefield = pelritoUtils.getCSVField(3, sTimefield, " ")
-                sTimefield = sTimefield.Replace(",", "-")
-                iHour = pelritoUtils.getCSVFieldI(0, sTimefield, "-")
-                iMins = pelritoUtils.getCSVFieldI(1, sTimefield, "-")
-                iSecs = pelritoUtils.getCSVFieldI(2, sTimefield, "-")
-                iMS = pelritoUtils.getCSVFieldI(3, sTimefield, "-")
-                ' Throws ArgumentOutOfRangeException if any parsed part is out of range, such as
-                ' hour 24.
-                dtTime = New Date(iYear, iMonth, iDay, iHour, iMins, iSecs, iMS)
-                oStreamWriter.WriteLine(sName & "|" & dtTime.ToString("HH:mm:ss.fff"))
-            Next
-        End If
+                    End If
+                Next
+            Else
+                'Static image based JPG or BMP are absed on filenames and file times
+                Dim sImages() As String = System.IO.Directory.GetFiles(sJPGCachefolder, "*." & _sEXT)
+                Array.Sort(sImages)
+                'Then basd it on image date/time??
+                'Ignore seconds give ee and milliseconds .000-.100
+                'EG 2008.05.09_18-41-58-739.JPG
+                Dim iFrameCount As Integer = 0
+                Dim dChainage As Double = 0
+                Dim dFPS As Double = 30
+                Dim bFirstHit As Boolean = True
+                Dim iYear, iMonth, iDay, iHour, iMins, iSecs, iMS As Integer
+                Dim dtTime As Date, dPrevTime As Date
+                For Each sImage As String In sImages
+                    Dim sName As String = IO.Path.GetFileNameWithoutExtension(sImage)
+                    dtTime = System.IO.File.GetCreationTime(sImage)
+                    dtTime = dtTime.AddSeconds(-1)
+                    iYear = dtTime.Year
+                    iMonth = dtTime.Month
+                    iDay = dtTime.Day
+                    Dim sTimefield As String = pelritoUtils.getCSVField(2, sName, "_")
+                    sTimefield = pelritoUtils.getCSVField(3, sTimefield, " ")
+                    sTimefield = sTimefield.Replace(",", "-")
+                    iHour = pelritoUtils.getCSVFieldI(0, sTimefield, "-")
+                    iMins = pelritoUtils.getCSVFieldI(1, sTimefield, "-")
+                    iSecs = pelritoUtils.getCSVFieldI(2, sTimefield, "-")
+                    iMS = pelritoUtils.getCSVFieldI(3, sTimefield, "-")
+                    ' Throws ArgumentOutOfRangeException if any parsed part is out of range, such as
+                    ' hour 24.
+                    dtTime = New Date(iYear, iMonth, iDay, iHour, iMins, iSecs, iMS)
+                    oStreamWriter.WriteLine(sName & "|" & dtTime.ToString("HH:mm:ss.fff"))
+                Next
+            End If
+        Catch
+            ' A FrameInfo.txt cut short would be reused by every later load, so it is removed.
+            oStreamWriter.Close()
+            IO.File.Delete(sFrameInfoFile)
+            Throw
+        End Try
         oStreamWriter.Close()
     End Sub
 
@@ -662,8 +669,10 @@ Public Class JPGplayerUI
             If Not bLineMode Then Exit Sub
             Dim g As Graphics = picJPG.CreateGraphics()
             If e.Y > picJPG.Height / 2 And (e.Y / picJPG.Height) < 0.9 Then
-                g.DrawLine(New Pen(Color.Aqua, 3), 0, e.Y, e.X - 10, e.Y)
-                g.DrawLine(New Pen(Color.Aqua, 3), e.X + 10, e.Y, picJPG.Width, e.Y)
+                Using oPen As New Pen(Color.Aqua, 3)
+                    g.DrawLine(oPen, 0, e.Y, e.X - 10, e.Y)
+                    g.DrawLine(oPen, e.X + 10, e.Y, picJPG.Width, e.Y)
+                End Using
                 _bLinedrawn = True
             End If
             g.Dispose()
