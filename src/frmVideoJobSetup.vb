@@ -31,14 +31,17 @@ Public Class frmVideoJobSetup
         lblWait.Visible = True
         pelritoUtils.pauseForSecs(1)
         Try
-            Dim zip As New Ionic.Zip.ZipFile(sZip)
-            ' Flattening puts every image straight into the temp folder, which is the only folder
-            ' FindFirstImageTime searches; subfolders are not searched.
-            zip.FlattenFoldersOnExtract = True
-            zip.ExtractAll(sTemp, Ionic.Zip.ExtractExistingFileAction.OverwriteSilently)
+            Using zip As New Ionic.Zip.ZipFile(sZip)
+                ' Flattening puts every image straight into the temp folder, which is the only folder
+                ' FindFirstImageTime searches; subfolders are not searched.
+                zip.FlattenFoldersOnExtract = True
+                zip.ExtractAll(sTemp, Ionic.Zip.ExtractExistingFileAction.OverwriteSilently)
+            End Using
         Catch
             ' On failure the wait label stays visible, now showing the error text, and the caller
-            ' leaves the start time unchanged.
+            ' leaves the start time unchanged. What was unpacked is removed, so a later try unpacks
+            ' the whole zip again.
+            IO.Directory.Delete(sTemp, True)
             lblWait.Text = "Error Unpacking"
             Return False
         End Try
@@ -142,7 +145,7 @@ Public Class frmVideoJobSetup
     End Sub
 
     Private Sub cboNumVideos_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboNumVideos.SelectedIndexChanged
-        If cboNumVideos.Text >= 2 Then GroupBox2.Visible = True
+        GroupBox2.Visible = (cboNumVideos.Text >= 2)
 
     End Sub
 
