@@ -61,6 +61,7 @@ Public Class MultiPlayerUI
         End While
 
         reader.Close()
+        Return True
     End Function
 
     Public Function LoadInfoFile(ByVal sINFO As String) As Boolean
