@@ -66,7 +66,7 @@ Public Class JPGplayerUI
             Dim ptWidthHeightImageCentre As New Point(oBM.Width / 2, oBM.Height / 2)
 
             'Scale up image to fit area
-            Dim fraction As Double = CDbl(pic.Width) / CDbl(pic.Height)      '0.8=84 width is on a height of 105
+            Dim fraction As Double = pic.Width / pic.Height      '0.8=84 width is on a height of 105
             'Now adjust the image centre point if zooming in/out
             Dim iHeight As Integer = CInt(oBM.Width / fraction)
             ' iHeight gives the source rectangle the control's aspect ratio. A 1000-wide image on
@@ -141,11 +141,7 @@ Public Class JPGplayerUI
         picJPG.Tag = sJPGfile
         lblFrameInfo.Text = "ok"
         lblFrameInfo.Refresh()
-        If _bPlaying Then
-            RaiseEvent eFrameSync(iNum, _StoryBoard(iNum).dChn, _StoryBoard(iNum).dPt, _StoryBoard(iNum).dtTime)
-        Else 'Not currently playing but forwards or backwars
-            RaiseEvent eFrameSync(iNum, _StoryBoard(iNum).dChn, _StoryBoard(iNum).dPt, _StoryBoard(iNum).dtTime)
-        End If
+        RaiseEvent eFrameSync(iNum, _StoryBoard(iNum).dChn, _StoryBoard(iNum).dPt, _StoryBoard(iNum).dtTime)
         _iLoadedImageNum = iNum
         lblFrameInfo.Text = _StoryBoard(iNum).sFile & " " & _StoryBoard(iNum).dtTime.ToString("HH:mm:ss.fff") & " chn:" & _StoryBoard(iNum).dChn.ToString("0.000") & " Spd:" & _StoryBoard(iNum).dSpeed.ToString("0.00")
         lblFrameInfo.Refresh()
@@ -275,12 +271,8 @@ Public Class JPGplayerUI
                 'Then basd it on image date/time??
                 'Ignore seconds give ee and milliseconds .000-.100
                 'EG 2008.05.09_18-41-58-739.JPG
-                Dim iFrameCount As Integer = 0
-                Dim dChainage As Double = 0
-                Dim dFPS As Double = 30
-                Dim bFirstHit As Boolean = True
                 Dim iYear, iMonth, iDay, iHour, iMins, iSecs, iMS As Integer
-                Dim dtTime As Date, dPrevTime As Date
+                Dim dtTime As Date
                 For Each sImage As String In sImages
                     Dim sName As String = IO.Path.GetFileNameWithoutExtension(sImage)
                     dtTime = System.IO.File.GetCreationTime(sImage)
@@ -354,21 +346,21 @@ Public Class JPGplayerUI
     ''' year. Otherwise today's date is used. The time is the second "|" field.
     ''' </summary>
     Private Function GetDateTimeOfFrame(ByVal sFrameInfoLine As String) As Date
-        Dim dtFirstFrameTime As Date = Date.Today
+        Dim dtFrameTime As Date = Date.Today
         Dim sFileName As String = pelritoUtils.getCSVField(0, sFrameInfoLine, "|")
         Dim sTime As String = pelritoUtils.getCSVField(1, sFrameInfoLine, "|")
         If pelritoUtils.getCharCount(sFileName, " ") = 3 Then  'if sFilename has 3 spaces (2010 06 18 13-23-23-258)
             'Filename contains date
             'Old format with whole date in filename (2010_06_18 13-23-23-258)
-            Dim iMonth As String, iDay As String
-            iMonth = pelritoUtils.getCSVField(1, sFileName, " ")
-            iDay = pelritoUtils.getCSVField(2, sFileName, " ")
-            dtFirstFrameTime = pelritoUtils.ToDate(iDay & "/" & iMonth & "/" & Date.Today.Year & " " & sTime)
+            Dim sMonth As String, sDay As String
+            sMonth = pelritoUtils.getCSVField(1, sFileName, " ")
+            sDay = pelritoUtils.getCSVField(2, sFileName, " ")
+            dtFrameTime = pelritoUtils.ToDate(sDay & "/" & sMonth & "/" & Date.Today.Year & " " & sTime)
         Else
             'Only time type
-            dtFirstFrameTime = pelritoUtils.ToDate(Date.Now.ToString("dd/MM/yyyy") & " " & sTime)
+            dtFrameTime = pelritoUtils.ToDate(Date.Now.ToString("dd/MM/yyyy") & " " & sTime)
         End If
-        Return dtFirstFrameTime
+        Return dtFrameTime
     End Function
     ''' <summary>
     ''' An empty file yields today at midnight.
@@ -465,7 +457,6 @@ Public Class JPGplayerUI
 
         Const iNotFoundValue As Integer = -1
         Dim sVideoFilename As String = pelritoUtils.GetSetting("VS" & iCameraNum & "MPG", sINFO, iNotFoundValue)
-        sJPGCachefolder = ""
         sJPGCachefolder = pelritoUtils.GetTempFolder & "\Video\" & System.IO.Path.GetFileNameWithoutExtension(sVideoFilename)
         If System.IO.Path.GetExtension(sVideoFilename).ToUpper = ".ZIP" Or True Then
             _bIsVideoBased = False
@@ -599,7 +590,7 @@ Public Class JPGplayerUI
     Public Sub ExactFrameSync(ByVal dChn As Double)
         Dim iNum As Integer = FindBestFrame(dChn)
         If iNum = -1 Then Exit Sub
-        If LoadImage(iNum) Then Exit Sub
+        LoadImage(iNum)
     End Sub
     ''' <summary>
     ''' 5 is normal, above 5 is faster and below is slower. At 30 FPS: normal jumps 6 frames every
@@ -623,11 +614,11 @@ Public Class JPGplayerUI
     End Sub
 
     Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
-        If e.KeyValue = 32 Then 'SPACEBAR
+        If e.KeyCode = Keys.Space Then
             If TimerFrameAdvance.Enabled Then Pause() Else Play()
-        ElseIf e.KeyValue = 39 Then
+        ElseIf e.KeyCode = Keys.Right Then
             QuickFrameAdvance(1)
-        ElseIf e.KeyValue = 37 Then
+        ElseIf e.KeyCode = Keys.Left Then
             QuickFrameAdvance(-1)
         End If
     End Sub
@@ -689,17 +680,17 @@ Public Class JPGplayerUI
     ''' frames the frame's own position is returned unchanged.
     ''' </summary>
     Private Function ModifiedCurrentLocation(ByVal pcWidth As Double, ByVal pcHeight As Double) As dPT3d
-        Dim dPT3d As New dPT3d(_StoryBoard(_iLoadedImageNum).dPt)
+        Dim dPt As New dPT3d(_StoryBoard(_iLoadedImageNum).dPt)
         If _iLoadedImageNum < _StoryBoard.Count - 5 Then
             Dim dBrg As Double, dDist As Double
-            dBrg = GetBearing(dPT3d.X, dPT3d.Y, _StoryBoard(_iLoadedImageNum + 3).dPt.X, _StoryBoard(_iLoadedImageNum + 3).dPt.Y)
+            dBrg = GetBearing(dPt.X, dPt.Y, _StoryBoard(_iLoadedImageNum + 3).dPt.X, _StoryBoard(_iLoadedImageNum + 3).dPt.Y)
             dDist = 0
             If pcHeight > 0.75 Then
                 dDist = 1
             Else
                 dDist = 3
             End If
-            BrgDistCalc2D(dPT3d.X, dPT3d.Y, dBrg, dDist, dPT3d.X, dPT3d.Y)
+            BrgDistCalc2D(dPt.X, dPt.Y, dBrg, dDist, dPt.X, dPt.Y)
             Dim dCross As Double = 0
             'Compensate for camera being off to left or right by 1 or 2m
             If pcWidth < 0.2 Then
@@ -713,10 +704,10 @@ Public Class JPGplayerUI
             End If
             ' Bearings are in radians, so adding PI/2 turns square to the direction of travel.
             dBrg += (Math.PI / 2)
-            BrgDistCalc2D(dPT3d.X, dPT3d.Y, dBrg, dCross, dPT3d.X, dPT3d.Y)
+            BrgDistCalc2D(dPt.X, dPt.Y, dBrg, dCross, dPt.X, dPt.Y)
 
         End If
-        Return dPT3d
+        Return dPt
     End Function
 
     ''' <summary>
@@ -727,13 +718,12 @@ Public Class JPGplayerUI
         Dim bLineMode As Boolean = (System.Windows.Forms.Control.ModifierKeys = Keys.Shift)
         If bLineMode Then
             If e.Y > picJPG.Height / 2 Then
-                Dim bMarkPoint As Boolean = True
-                Dim dPT3d As dPT3d
+                Dim dPt As dPT3d
                 Dim pcWidth As Double = e.X / picJPG.Width
                 Dim pcHeight As Double = e.Y / picJPG.Height
                 If (picJPG.Tag = "") Then Exit Sub
-                dPT3d = ModifiedCurrentLocation(pcWidth, pcHeight)
-                RaiseEvent eFrameClick(dPT3d, picJPG.Tag)
+                dPt = ModifiedCurrentLocation(pcWidth, pcHeight)
+                RaiseEvent eFrameClick(dPt, picJPG.Tag)
             End If
         Else
             picJPG.Image = Nothing
@@ -783,10 +773,10 @@ Public Class JPGplayerUI
     Public Function FindFrameTime(ByVal dtTime As Date)
         Dim iFrame As Integer
         For Each oFrameInfo As clsFrameInfo In _StoryBoard
-            If oFrameInfo.dtTime > dtTime Then LoadImage(iFrame) : Return (True)
+            If oFrameInfo.dtTime > dtTime Then LoadImage(iFrame) : Return True
             iFrame += 1
         Next
-        Return (False)
+        Return False
     End Function
     Public Function GetLoadedImageName() As String
         GetLoadedImageName = (picJPG.Tag)
