@@ -50,7 +50,6 @@ Public Class frmVideoJobSetup
     End Function
 
     Private Sub LoadIndividualVideo(ByVal iVideo As Integer)
-        Dim s As String = ""
         If iVideo = 1 Then
             txtStream1.Text = pelritoUtils.GetSetting("VS" & iVideo & "MPG", _sINFO)
             txtStartTime1.Text = pelritoUtils.GetSetting("VS" & iVideo & "StartTime", _sINFO)
@@ -134,7 +133,7 @@ Public Class frmVideoJobSetup
         End If
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtStream1.TextChanged
+    Private Sub txtStream1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtStream1.TextChanged
 
     End Sub
 
