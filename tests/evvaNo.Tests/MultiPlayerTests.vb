@@ -1,15 +1,15 @@
 ''' <summary>
-''' J4 load a job, J6 playback, J7 sync, J9 mark a point, J10 geometry and J11 queries, through
+''' Loading a job, playback, sync, marking a point, centreline geometry and queries, through
 ''' MultiPlayerUI with its RemoteControlUI.
 ''' </summary>
 Public Class MultiPlayerTests
     Private Const CL As String = "{""_FOID"":""CL1"",""STARTCHN"":""1000"",""_GEOM"":""LINESTRING (1000 2000, 1000 2300)""}"
 
     <Fact>
-    Public Sub J4_LoadInfoFile_CancelReturnsFalseAndAcceptLoadsThePlayers()
+    Public Sub LoadInfoFile_CancelReturnsFalseAndAcceptLoadsThePlayers()
         Dim sDir As String = NewFolder()
-        Dim sInfo As String = MakeJob(sDir, "J4run")
-        AddCamera2(sInfo, "J4cam2")
+        Dim sInfo As String = MakeJob(sDir, "LoadRun")
+        AddCamera2(sInfo, "LoadCam2")
         Dim m As New MultiPlayerUI
         Host(m)
         Answer(Function(f) TypeOf f Is frmVideoJobSetup, Sub(f) ClickLink(CType(f, frmVideoJobSetup).lnkAbort))
@@ -31,8 +31,8 @@ Public Class MultiPlayerTests
     End Sub
 
     <Fact>
-    Public Sub J6_LinkAndPlayStatePlayPauseAndTheEndPausesAll()
-        Dim m As MultiPlayerUI = LoadedMulti(MakeJob(NewFolder(), "J6multi"))
+    Public Sub LinkAndPlayStatePlayPauseAndTheEndPausesAll()
+        Dim m As MultiPlayerUI = LoadedMulti(MakeJob(NewFolder(), "PlayMulti"))
         Dim p As JPGplayerUI = m.myJPGplayer1
         Assert.Equal(0, m.PlayState(-1))
         ClickLink(m.myRemoteControl.lnkPlay)
@@ -55,9 +55,9 @@ Public Class MultiPlayerTests
     End Sub
 
     <Fact>
-    Public Sub J7_EachFrameOfPlayer1MovesTheRemoteAndPlayer2AndRaisesThePosition()
-        Dim sInfo As String = MakeJob(NewFolder(), "J7multi")
-        AddCamera2(sInfo, "J7cam2")
+    Public Sub EachFrameOfPlayer1MovesTheRemoteAndPlayer2AndRaisesThePosition()
+        Dim sInfo As String = MakeJob(NewFolder(), "NavigateMulti")
+        AddCamera2(sInfo, "NavigateCam2")
         Dim m As MultiPlayerUI = LoadedMulti(sInfo)
         Dim aPos As New List(Of String)
         AddHandler m.eNewVideoPosition, Sub(i, x, y) aPos.Add(i & ":" & x.ToString("0.000") & "," & y.ToString("0.000"))
@@ -70,9 +70,9 @@ Public Class MultiPlayerTests
     End Sub
 
     <Fact>
-    Public Sub J9_ShiftMoveDrawsTheGuideAndShiftClickRecordsThePoint()
+    Public Sub ShiftMoveDrawsTheGuideAndShiftClickRecordsThePoint()
         Dim sDir As String = NewFolder()
-        Dim m As MultiPlayerUI = LoadedMulti(MakeJob(sDir, "J9run", 10, WriteCL(sDir, CL)))
+        Dim m As MultiPlayerUI = LoadedMulti(MakeJob(sDir, "MarkRun", 10, WriteCL(sDir, CL)))
         Dim pic As PictureBox = m.myJPGplayer1.picJPG
         Dim aRec As New List(Of Double())
         AddHandler m.eRecordVideoPosition, Sub(i, x, y, c, o) aRec.Add(New Double() {i, Math.Round(x, 6), Math.Round(y, 6), Math.Round(c, 6), Math.Round(o, 6)})
@@ -91,10 +91,10 @@ Public Class MultiPlayerTests
     End Sub
 
     <Fact>
-    Public Sub J9_RecordedChainageTakesStartChnOnlyWithACentreline()
+    Public Sub RecordedChainageTakesStartChnOnlyWithACentreline()
         For Each a As String() In {New String() {"", "-1,-1"}, New String() {CL.Replace("""STARTCHN"":""1000"",", ""), "100,-1"}}
             Dim sDir As String = NewFolder()
-            Dim m As MultiPlayerUI = LoadedMulti(MakeJob(sDir, "J9cl", 1, If(a(0) = "", "", WriteCL(sDir, a(0)))))
+            Dim m As MultiPlayerUI = LoadedMulti(MakeJob(sDir, "MarkCl", 1, If(a(0) = "", "", WriteCL(sDir, a(0)))))
             Dim sRec As String = ""
             AddHandler m.eRecordVideoPosition, Sub(i, x, y, c, o) sRec = c & "," & o
             m.RaiseRecordingEvent(999, 2100)
@@ -103,23 +103,23 @@ Public Class MultiPlayerTests
     End Sub
 
     <Fact>
-    Public Sub J10_ExtractAlignementGeomFollowsTheCentrelineAtTheOffset()
+    Public Sub ExtractAlignementGeomFollowsTheCentrelineAtTheOffset()
         Dim sDir As String = NewFolder()
         Dim sBent As String = "{""_FOID"":""CL2"",""STARTCHN"":""1000"",""_GEOM"":""LINESTRING (1000 2000, 1000 2010, 1010 2010)""}"
-        Dim m As MultiPlayerUI = LoadedMulti(MakeJob(sDir, "J10run", 1, WriteCL(sDir, sBent)))
+        Dim m As MultiPlayerUI = LoadedMulti(MakeJob(sDir, "GeometryRun", 1, WriteCL(sDir, sBent)))
         Dim aPts As New List(Of dPT3d) From {New dPT3d()}
         m.ExtractAlignementGeom(1000, 1015, 2, aPts)
         Assert.Equal({"1002,2000", "1002,2010", "1005,2008"}, aPts.Select(Function(p) Math.Round(p.X, 6) & "," & Math.Round(p.Y, 6)))
-        Dim mNone As MultiPlayerUI = LoadedMulti(MakeJob(NewFolder(), "J10none", 1))
+        Dim mNone As MultiPlayerUI = LoadedMulti(MakeJob(NewFolder(), "GeometryNone", 1))
         mNone.ExtractAlignementGeom(1000, 1015, 2, aPts)
         Assert.Empty(aPts)
     End Sub
 
     <Fact>
-    Public Sub J11_QueriesTellTheFrameOnScreenAndTheCount()
-        Dim m As MultiPlayerUI = LoadedMulti(MakeJob(NewFolder(), "J11run"))
+    Public Sub QueriesTellTheFrameOnScreenAndTheCount()
+        Dim m As MultiPlayerUI = LoadedMulti(MakeJob(NewFolder(), "QueryRun"))
         m.myJPGplayer1.SetSpecificFrame(3)
-        Assert.EndsWith("J11run_000003_2026 06 18 13-23-23-300.jpg", m.GetMainImageName())
+        Assert.EndsWith("QueryRun_000003_2026 06 18 13-23-23-300.jpg", m.GetMainImageName())
         Assert.True(IO.File.Exists(m.GetMainImageName()))
         Assert.Equal(10, m.myJPGplayer1.GetFrameCount())
     End Sub

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J5 storyboard, J6 playback, J7 navigation, J8 zoom and J11 queries, through JPGplayerUI.
+''' The storyboard, playback, navigation, zoom and queries, through JPGplayerUI.
 ''' </summary>
 Public Class PlayerTests
     Private Function LoadedPlayer(ByVal sRun As String) As JPGplayerUI
@@ -11,38 +11,38 @@ Public Class PlayerTests
     End Function
 
     <Fact>
-    Public Sub J5_LoadPlayer_PlacesFramesAndDrawsTheFirst()
+    Public Sub LoadPlayer_PlacesFramesAndDrawsTheFirst()
         Dim sDir As String = NewFolder()
         Dim p As New JPGplayerUI With {.Size = New Size(400, 300)}
         Host(p)
-        Assert.True(p.LoadPlayer(MakeJob(sDir, "J5run"), 1))
+        Assert.True(p.LoadPlayer(MakeJob(sDir, "StoryRun"), 1))
         Pump(200)
         Dim aRows = ReadCSV(sDir & "/job.CSV")
         Assert.Equal(10, aRows.Count)
         For i As Integer = 0 To 9
-            Assert.Equal("J5run_" & i.ToString("000000") & "_2026 06 18 13-23-23-" & (i * 100).ToString("000"), aRows(i)(0))
+            Assert.Equal("StoryRun_" & i.ToString("000000") & "_2026 06 18 13-23-23-" & (i * 100).ToString("000"), aRows(i)(0))
             Assert.Equal("1000.000", aRows(i)(2))
             Assert.Equal((2030 + i).ToString("0.000"), aRows(i)(3))
             Assert.Equal(30 + i, CDbl(aRows(i)(4)), 6)
         Next
-        Assert.True(IO.File.Exists(StreamFolder("J5run") & "/FrameInfo.txt"))
+        Assert.True(IO.File.Exists(StreamFolder("StoryRun") & "/FrameInfo.txt"))
         Assert.Equal(10, p.GetFrameCount())
-        Assert.EndsWith("J5run_000000_2026 06 18 13-23-23-000.jpg", p.GetLoadedImageName())
-        Assert.StartsWith("J5run_000000_", p.lblFrameInfo.Text)
+        Assert.EndsWith("StoryRun_000000_2026 06 18 13-23-23-000.jpg", p.GetLoadedImageName())
+        Assert.StartsWith("StoryRun_000000_", p.lblFrameInfo.Text)
         Assert.Equal(Color.Black.ToArgb(), ScreenPixel(p.picJPG, 50, 150).ToArgb())
     End Sub
 
     <Fact>
-    Public Sub J5_LoadPlayer_WithNoImagesReturnsFalse()
+    Public Sub LoadPlayer_WithNoImagesReturnsFalse()
         Dim sDir As String = NewFolder()
-        Dim sInfo As String = MakeJob(sDir, "J5empty")
+        Dim sInfo As String = MakeJob(sDir, "StoryEmpty")
         pelritoUtils.SetSetting("VS1MPG", sDir & "/Missing.zip", sInfo)
         Assert.False(New JPGplayerUI().LoadPlayer(sInfo, 1))
     End Sub
 
     <Fact>
-    Public Sub J6_SpaceKeyPlaysAtTheSpeedsJumpAndPauses()
-        Dim p As JPGplayerUI = LoadedPlayer("J6run")
+    Public Sub SpaceKeyPlaysAtTheSpeedsJumpAndPauses()
+        Dim p As JPGplayerUI = LoadedPlayer("PlayRun")
         p.Setplaybackspeed(9)
         Raise(p.TextBox1, "OnKeyDown", New KeyEventArgs(Keys.Space))
         Dim dtEnd As Date = Date.Now.AddSeconds(3)
@@ -56,8 +56,8 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
-    Public Sub J7_KeysWheelAndCallsDrawTheFrameAskedFor()
-        Dim p As JPGplayerUI = LoadedPlayer("J7run")
+    Public Sub KeysWheelAndCallsDrawTheFrameAskedFor()
+        Dim p As JPGplayerUI = LoadedPlayer("NavigateRun")
         HoldKeys(Keys.None)
         Raise(p.TextBox1, "OnKeyDown", New KeyEventArgs(Keys.Right))
         Assert.Equal(1, FrameOf(p))
@@ -77,8 +77,8 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
-    Public Sub J7_ExactFrameSyncFindsTheChainageGoingForwardAndBack()
-        Dim p As JPGplayerUI = LoadedPlayer("J7sync")
+    Public Sub ExactFrameSyncFindsTheChainageGoingForwardAndBack()
+        Dim p As JPGplayerUI = LoadedPlayer("NavigateSync")
         For Each a As Double() In {New Double() {34.5, 5}, New Double() {36.5, 7}, New Double() {31.5, 2}, New Double() {50, 2}}
             p.ExactFrameSync(a(0))
             Assert.Equal(CInt(a(1)), FrameOf(p))
@@ -86,8 +86,8 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
-    Public Sub J8_CtrlWheelZoomsAboutTheCursorUntilTheFrameChanges()
-        Dim p As JPGplayerUI = LoadedPlayer("J8run")
+    Public Sub CtrlWheelZoomsAboutTheCursorUntilTheFrameChanges()
+        Dim p As JPGplayerUI = LoadedPlayer("ZoomRun")
         Dim isWhite = Function() ScreenPixel(p.picJPG, 120, 150).GetBrightness() > 0.5
         Assert.False(isWhite())
         HoldKeys(Keys.Control)
@@ -121,10 +121,10 @@ Public Class PlayerTests
     End Function
 
     <Fact>
-    Public Sub J5_FramesArePlacedBetweenFixesAndDroppedPastTheTrackAndBadGGALinesAreSkipped()
+    Public Sub FramesArePlacedBetweenFixesAndDroppedPastTheTrackAndBadGGALinesAreSkipped()
         Dim sDir As String = NewFolder()
-        Dim sInfo As String = MakeJob(sDir, "J5track", 0)
-        MakeFrames(StreamFolder("J5track"), "J5track", FirstFix.AddHours(1).AddSeconds(0.6), 10, 200)
+        Dim sInfo As String = MakeJob(sDir, "StoryTrack", 0)
+        MakeFrames(StreamFolder("StoryTrack"), "StoryTrack", FirstFix.AddHours(1).AddSeconds(0.6), 10, 200)
         Dim sBad As String = "$GPRMC,122320.00,A,5130.0000,N,00005.0000,W,0.0,0.0,180626,,,A*6B,1000.000,2900.000,25.1" & vbLf &
                              "$GPGGA,122320.50,5130.0000,N,00005.0000,W,1,08,0.9,25.1,M,34.0,M,,0000,1000.000,2500.000,25.1" & vbLf &
                              "$GPGGA,122320.70,5130.0000,N,00005.0000,W,1,08,0.9,25.1,M,34.0,M,,0000*47,1000.000" & vbLf
@@ -133,10 +133,10 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
-    Public Sub J5_GGATimesTakeTheGMTOffsetAcrossMidnight()
+    Public Sub GGATimesTakeTheGMTOffsetAcrossMidnight()
         Dim sDir As String = NewFolder()
-        Dim sInfo As String = MakeJob(sDir, "J5night", 0)
-        MakeFrames(StreamFolder("J5night"), "J5night", New Date(2026, 6, 19, 0, 0, 3), 3, 100)
+        Dim sInfo As String = MakeJob(sDir, "StoryNight", 0)
+        MakeFrames(StreamFolder("StoryNight"), "StoryNight", New Date(2026, 6, 19, 0, 0, 3), 3, 100)
         WriteGGA(sDir & "/job.LOG", NorthRun(New Date(2026, 6, 18, 23, 0, 0), 20))
         Assert.Equal({30, 31, 32}, Chainages(sInfo))
         pelritoUtils.SetSetting("GMToffset", "0", sInfo)
@@ -144,16 +144,16 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
-    Public Sub J5_BmpIsChosenBeforeJpgAndFrameInfoIsBuiltOnce()
+    Public Sub BmpIsChosenBeforeJpgAndFrameInfoIsBuiltOnce()
         Dim sDir As String = NewFolder()
-        Dim sInfo As String = MakeJob(sDir, "J5bmp", 4)
-        MakeFrames(StreamFolder("J5bmp"), "J5bmp", FirstFix.AddHours(1).AddSeconds(5), 2, 100, "bmp")
+        Dim sInfo As String = MakeJob(sDir, "StoryBmp", 4)
+        MakeFrames(StreamFolder("StoryBmp"), "StoryBmp", FirstFix.AddHours(1).AddSeconds(5), 2, 100, "bmp")
         Dim p As New JPGplayerUI
         Host(p)
         p.LoadPlayer(sInfo, 1)
         Assert.Equal(2, p.GetFrameCount())
-        Assert.EndsWith("J5bmp_000000_2026 06 18 13-23-25-000.bmp", p.GetLoadedImageName())
-        MakeFrames(StreamFolder("J5bmp"), "J5bmp", FirstFix.AddHours(1).AddSeconds(6), 3, 100, "bmp")
+        Assert.EndsWith("StoryBmp_000000_2026 06 18 13-23-25-000.bmp", p.GetLoadedImageName())
+        MakeFrames(StreamFolder("StoryBmp"), "StoryBmp", FirstFix.AddHours(1).AddSeconds(6), 3, 100, "bmp")
         p.LoadPlayer(sInfo, 1)
         Assert.Equal(2, p.GetFrameCount())
     End Sub

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J1 job setup, J2 image stream and J3 references, through frmVideoJobSetup.
+''' Job setup, the image stream and the references, through frmVideoJobSetup.
 ''' </summary>
 Public Class SetupTests
     Private Function SetupOn(ByVal sInfo As String) As frmVideoJobSetup
@@ -9,7 +9,7 @@ Public Class SetupTests
     End Function
 
     <Fact>
-    Public Sub J1_ShowsTheStoredSettingsAndAcceptWritesThemBack()
+    Public Sub ShowsTheStoredSettingsAndAcceptWritesThemBack()
         Dim sInfo As String = NewFolder() & "/job.info"
         pelritoUtils.SetSetting("NumVideos", "0", sInfo)
         pelritoUtils.SetSetting("VS2MPG", "cam2.zip", sInfo)
@@ -35,7 +35,7 @@ Public Class SetupTests
     End Sub
 
     <Fact>
-    Public Sub J1_CancelWritesNothing()
+    Public Sub CancelWritesNothing()
         Dim sInfo As String = NewFolder() & "/job.info"
         pelritoUtils.SetSetting("GMToffset", "-3", sInfo)
         Dim sBefore As String = IO.File.ReadAllText(sInfo)
@@ -50,19 +50,19 @@ Public Class SetupTests
     End Sub
 
     <Fact>
-    Public Sub J2_LocateUnpacksTheStreamFlatAndFillsTheStartTime()
+    Public Sub LocateUnpacksTheStreamFlatAndFillsTheStartTime()
         Dim sDir As String = NewFolder()
-        Dim sZip As String = MakeZip(sDir & "/J2run.zip", "J2run", FirstFix, 3)
+        Dim sZip As String = MakeZip(sDir & "/StreamRun.zip", "StreamRun", FirstFix, 3)
         Dim f As frmVideoJobSetup = SetupOn(sDir & "/job.info")
         f.Show()
         AnswerFileDialog("Select Primary Image Stream", sZip)
         ClickLink(f.lnkBrowse1)
-        Dim sFirst As String = StreamFolder("J2run") & "/J2run_000000_2026 06 18 12-23-20-000.jpg"
+        Dim sFirst As String = StreamFolder("StreamRun") & "/StreamRun_000000_2026 06 18 12-23-20-000.jpg"
         Assert.Equal(sZip, f.txtStream1.Text)
-        Assert.Equal(3, IO.Directory.GetFiles(StreamFolder("J2run")).Length)
+        Assert.Equal(3, IO.Directory.GetFiles(StreamFolder("StreamRun")).Length)
         Assert.Equal(IO.File.GetCreationTime(sFirst).ToString("HH:mm:ss.fff"), f.txtStartTime1.Text)
         f.txtStartTime1.Text = ""
-        f.txtStream1.Text = StreamFolder("J2run")
+        f.txtStream1.Text = StreamFolder("StreamRun")
         Answer(Function(x) x.Text = "evvaNo", Sub(x) PressButton(x, "Yes"))
         Raise(f.txtStream1, "OnLostFocus", EventArgs.Empty)
         Assert.Equal(IO.File.GetCreationTime(sFirst).ToString("HH:mm:ss.fff"), f.txtStartTime1.Text)
@@ -70,27 +70,27 @@ Public Class SetupTests
     End Sub
 
     <Fact>
-    Public Sub J2_AnUnreadableZipShowsErrorAndAFilledFolderIsNotUnpackedAgain()
+    Public Sub AnUnreadableZipShowsErrorAndAFilledFolderIsNotUnpackedAgain()
         Dim sDir As String = NewFolder()
-        IO.File.WriteAllText(sDir & "/J2bad.zip", "not a zip")
-        Dim sZip As String = MakeZip(sDir & "/J2kept.zip", "J2kept", FirstFix, 2)
-        IO.Directory.CreateDirectory(StreamFolder("J2kept"))
-        IO.File.WriteAllText(StreamFolder("J2kept") & "/old.txt", "")
+        IO.File.WriteAllText(sDir & "/StreamBad.zip", "not a zip")
+        Dim sZip As String = MakeZip(sDir & "/StreamKept.zip", "StreamKept", FirstFix, 2)
+        IO.Directory.CreateDirectory(StreamFolder("StreamKept"))
+        IO.File.WriteAllText(StreamFolder("StreamKept") & "/old.txt", "")
         Dim f As frmVideoJobSetup = SetupOn(sDir & "/job.info")
         f.Show()
-        AnswerFileDialog("Select Secondary Image Stream", sDir & "/J2bad.zip")
+        AnswerFileDialog("Select Secondary Image Stream", sDir & "/StreamBad.zip")
         ClickLink(f.lnkBrowse2)
         Assert.Equal("Error Unpacking", f.lblWait.Text)
         Assert.True(f.lblWait.Visible)
         Assert.Equal("", f.txtStartTime2.Text)
         AnswerFileDialog("Select Secondary Image Stream", sZip)
         ClickLink(f.lnkBrowse2)
-        Assert.Equal({"old.txt"}, IO.Directory.GetFiles(StreamFolder("J2kept")).Select(Function(s) IO.Path.GetFileName(s)))
+        Assert.Equal({"old.txt"}, IO.Directory.GetFiles(StreamFolder("StreamKept")).Select(Function(s) IO.Path.GetFileName(s)))
         f.Close()
     End Sub
 
     <Fact>
-    Public Sub J3_LocateReferencesAppendsTheCentrelineToTheJobOnce()
+    Public Sub LocateReferencesAppendsTheCentrelineToTheJobOnce()
         Dim sDir As String = NewFolder()
         Dim sCL As String = WriteCL(sDir, "{""_FOID"":""CL1"",""STARTCHN"":""1000"",""_GEOM"":""LINESTRING (1000 2000, 1000 2300)""}")
         Dim f As frmVideoJobSetup = SetupOn(sDir & "/job.info")

@@ -3,7 +3,7 @@ Imports System.Reflection
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Test data in the forms of ../shared/JOBS.md, and ways to drive the controls as a person would.
+''' Test data in the README's input forms, and ways to drive the controls as a person would.
 ''' </summary>
 Friend Module TestKit
     ''' <summary>A north run along X = 1000 from Y = 2000 at 10 a second, fixes from 12:23:20 GMT.</summary>
